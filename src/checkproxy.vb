@@ -253,7 +253,7 @@ end if
 
                         ElseIf IPCount = 2 Then
                             If seckey < 4 Then
-                                If bytes(index + i) < 57 And bytes(index + i) >= 48 Then
+                                If bytes(index + i) <= 57 And bytes(index + i) >= 48 Then
                                     seckey = seckey + 1
                                 ElseIf bytes(index + i) = 46 Then
                                     IPCount = IPCount + 1
@@ -293,7 +293,7 @@ end if
                                         Dim proxypost As String = ""
                                         ' Copies the bytes index..index+i-1, that is "ip:port",
                                         ' from the start digit up to the byte that ended the port.
-                                        Dim text1(i) As Byte
+                                        Dim text1(i - 1) As Byte
                                         For b As Integer = 0 To (i - 1)
                                             text1(b) = bytes(index + b)
                                         Next
@@ -405,7 +405,7 @@ Me.visible=true
 
 
     ''' <summary>
-    ''' Stop flag shared with the test thread; reset to False before each new thread starts.
+    ''' Stop flag for buttonTest; reset to False before each run.
     ''' </summary>
     Public Shared s As Boolean
 
@@ -473,11 +473,11 @@ Me.visible=true
             Me.FindForm.Refresh()
         End If
     End Sub
-    '使用另个线程测试代理
+    '测试代理
 
     Sub buttonTest()
-        ' Runs on a worker thread. This turns off cross-thread checks for every control so the
-        ' loop can update the lists directly.
+        ' Runs on the UI thread, posted by btnproxytest_Click: Mono's controls take no calls from
+        ' another thread. DoEvents after each proxy lets the 停止测试 click through.
         CheckForIllegalCrossThreadCalls = False '忽略跨线程调用操作UI的异常
 
         Dim i As Object = lstproxy.Items.Count
@@ -526,6 +526,7 @@ Me.visible=true
                 lstproxy.SelectedIndex = j
                 ' s is the stop flag from btnproxytest_Click, checked after each proxy. Rows not
                 ' yet tested stay blank and are counted as unavailable below.
+                Application.DoEvents()
                 If s = True Then
                     Exit For
                 End If
@@ -605,15 +606,14 @@ Me.visible=true
     End Sub
 
     Private Sub btnproxytest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnproxytest.Click
-        ' The button caption is the toggle state: the worker sets "停止测试" while it runs and puts
-        ' "测试代理" back when it ends. Stopping re-enables the controls at once, even while the
-        ' current request is still running.
+        ' The button caption is the toggle state: buttonTest sets "停止测试" while it runs and puts
+        ' "测试代理" back when it ends. Stopping re-enables the controls at once; buttonTest stops
+        ' after the current proxy.
         If btnproxytest.Text = "测试代理" Then
 
 
-            Dim thr As New Thread(AddressOf buttonTest)
             s = False
-            thr.Start()
+            Me.BeginInvoke(New MethodInvoker(AddressOf buttonTest))
             btnFindproxy.Enabled = False
             btnUseProxy.Enabled = False
             lstproxy.Enabled = False
