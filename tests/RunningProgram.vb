@@ -22,7 +22,8 @@ Public NotInheritable Class RunningProgram
         Form = Shown(Of checkproxy)()
     End Sub
 
-    ' Waits for a form of the program to be shown, its Load event over.
+    ' Waits for a form of the program to be shown, its Load event over: Mono's Form sets shown_raised
+    ' then.
     Public Shared Function Shown(Of T As Form)() As T
         Dim raised As FieldInfo = GetType(Form).GetField("shown_raised", BindingFlags.NonPublic Or BindingFlags.Instance)
         Return WaitFor(Function() Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) CBool(raised.GetValue(f))))
@@ -65,7 +66,8 @@ Public NotInheritable Class RunningProgram
         Return messages
     End Function
 
-    ' Waits for the next message box, from whatever thread, answers it with OK and gives its text.
+    ' Waits for the next message box, answers it with OK and gives its text, which Mono's message
+    ' box keeps in msgbox_text.
     Public Function Answer(Optional ByVal box As Form = Nothing) As String
         box = If(box, WaitFor(AddressOf MessageBox))
         Dim text As String = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
