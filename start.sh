@@ -10,5 +10,5 @@ nginx -p stubs/web -c nginx.conf -e stderr &
 web=$!
 trap 'kill $web' EXIT
 export http_proxy=http://127.0.0.1:18080 MONO_IOMAP=all
-if [ -n "$DISPLAY" ]; then display=; else display="xvfb-run -a"; fi
+if [ -n "$DISPLAY" ]; then display=; else display='xvfb-run -a -s -noreset'; fi
 $display mono src/bin/Debug/net48/WindowsApplication1.exe
