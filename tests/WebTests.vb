@@ -10,8 +10,8 @@ Public Class WebTests
         Return addresses.Select(Function(address, i) "......在线代理地址" & i + 1 & ".....................................:" & address).ToArray()
     End Function
 
-    Private Shared Function Listed(ByVal program As RunningProgram) As String()
-        Return program.Run(Function() program.Control(Of ListBox)("lstproxy").Items.Cast(Of String)().ToArray())
+    Private Shared Function Listed(ByVal program As RunningProgram, Optional ByVal list As String = "lstproxy") As String()
+        Return program.Run(Function() program.Control(Of ListBox)(list).Items.Cast(Of String)().ToArray())
     End Function
 
     <Fact>
@@ -52,7 +52,7 @@ Public Class WebTests
         End Using
     End Sub
 
-    ' 测试代理 runs on a thread of its own: its click returns at once and its message comes later.
+    ' 测试代理's click returns at once: buttonTest, posted after it, brings the message later.
     Private Shared Function TestProxies(ByVal program As RunningProgram) As String
         Dim test As Button = program.Control(Of Button)("btnproxytest")
         program.Press(test)
@@ -70,7 +70,7 @@ Public Class WebTests
 
             program.Run(Sub() program.Control(Of CheckBox)("chkSelect").Checked = True)
             Assert.Equal("可用代理3个", TestProxies(program))
-            Dim times As String() = program.Run(Function() program.Control(Of ListBox)("lsttime").Items.Cast(Of String)().ToArray())
+            Dim times As String() = Listed(program, "lsttime")
             For i As Integer = 0 To FirstSite.Length - 1
                 Assert.Matches(If({0, 1, 3}.Contains(i), "^\d+ms$", "^超时$"), times(i))
             Next
