@@ -163,6 +163,7 @@ end if
             Dim MyStreamReader As New System.IO.StreamReader(response.GetResponseStream, System.Text.Encoding.Default)
 
             Dim st As String = MyStreamReader.ReadToEnd
+            response.Close()
             Dim num As Integer = st.IndexOf("hyadv<a href=")
             ' "hyadv<a href=" is 13 characters plus the opening quote, hence 14. The extra 1 in
             ' the length drops the closing quote before the space.
@@ -188,6 +189,7 @@ end if
 
             Dim MyStreamReader As System.IO.StreamReader = New System.IO.StreamReader(response.GetResponseStream, System.Text.Encoding.Default)
             Dim st As String = MyStreamReader.ReadToEnd
+            response.Close()
             Dim siteIndex = st.IndexOf("hysite")
             ' The count is the single character after "hysite", so at most 9 sites can be listed.
             Dim num1 As Integer = st.Substring(siteIndex + 6, 1)
@@ -202,7 +204,6 @@ end if
                 sa(i) = site
             Next
             SearchSiteaddresslist = sa
-            response.Close()
         Catch ex As Exception
             SearchSiteaddresslist = Nothing
         End Try
@@ -224,6 +225,7 @@ end if
 
             Dim MyStreamReader As System.IO.StreamReader = New System.IO.StreamReader(response.GetResponseStream, System.Text.Encoding.Default)
             Dim st As String = MyStreamReader.ReadToEnd
+            response.Close()
             Dim bytes As Byte() = System.Text.Encoding.ASCII.GetBytes(st)
             Dim Len = bytes.Length
             If bytes(0) <> 46 Then
@@ -231,14 +233,14 @@ end if
             ' Scans the page one ASCII byte at a time for text shaped like "a.b.c.d:port".
             ' Non-ASCII characters become '?' in the byte array, one byte per character, so byte
             ' offsets still match positions in st. A candidate must start with a digit 1-9, and
-            ' the inner loop looks at most 19 bytes past it.
+            ' the inner loop looks at most 19 bytes past it, and not past the page's end.
             For index As Integer = 0 To Len - 10
                 If bytes(index) <= 57 And bytes(index) > 48 Then
                     Dim IPCount As Integer = 0
                     Dim Count As Integer = 0
                     Dim seckey As Integer = 0
                     Dim portkey As Integer = 0
-                    For i As Integer = 1 To 19
+                    For i As Integer = 1 To Math.Min(19, Len - 1 - index)
                         If i <= 7 Then
                             If bytes(index + i) <= 57 And bytes(index + i) >= 48 Then
                             ElseIf bytes(index + i) = 46 Then
@@ -324,7 +326,6 @@ end if
 
                 End If
             Next
-            response.Close()
         Catch ex As Exception
             MsgBox("搜索超时 或 请输入正确地址！")
         End Try
@@ -449,7 +450,11 @@ Me.visible=true
             ' checkproxy_Load. The caption strings there, here and in btnUseProxy_Click must stay
             ' identical.
             If Me.Text = "hy试用版-搜索结果很少,只能使用前6个代理" Then
-                SearchProxy(SearchSiteaddresslist.GetValue(0), lstproxy)
+                Try
+                    SearchProxy(SearchSiteaddresslist.GetValue(0), lstproxy)
+                Catch ex As Exception
+                    MsgBox("搜索前请确保可上网 或 设置一个可用代理！搜索引擎连接不上")
+                End Try
             Else
                 Try
                     ' Every reference to SearchSiteaddresslist downloads and parses the list page
@@ -532,7 +537,9 @@ Me.visible=true
                 End If
 
             Next
-            For j As Integer = 0 To (i - 1)
+            ' Counts the rows lsttime holds now: a 搜索代理 click let in by DoEvents after 停止测试
+            ' clears both lists.
+            For j As Integer = 0 To (lsttime.Items.Count - 1)
                 If lsttime.Items.Item(j) = "超时" Or lsttime.Items.Item(j) = "" Then
                     b = b + 1
                 End If
@@ -713,7 +720,7 @@ Me.visible=true
         Dim vsubresz As RegistryKey = rsz.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
         Dim bre As Integer = 0
 
-        Dim prs As Object = vsubresz.GetValue("ProxyEnable").ToString
+        Dim prs As Object = vsubresz.GetValue("ProxyEnable", 0).ToString
         Try
             Dim rserr = vsubresz.GetValue("AutoConfigURL").ToString
         Catch ex As Exception

@@ -111,9 +111,6 @@ Public NotInheritable Class StandIns
     Private ReadOnly web As Process = Process.Start(New ProcessStartInfo("nginx", "-p ../../../../stubs/web -c nginx.conf -e stderr") With {.UseShellExecute = False, .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory})
 
     Public Sub New()
-        ' Each start of the program leaves its ad page's response open, as one run may; the tests
-        ' start it many times in one process.
-        Net.ServicePointManager.DefaultConnectionLimit = 100
         Global.InternetSettings.InternetSettings.Main()
         RunningProgram.WaitFor(Function() Listening())
     End Sub

@@ -36,8 +36,30 @@ Public Class WebTests
             Assert.Equal({"共搜索到7条"}, program.Click(program.Control(Of Button)("btnFindproxy")))
             ' Exact rows: a '9' in the third octet is taken, and no row ends in a NUL.
             Assert.Equal(Rows(FirstSite), Listed(program))
+
+            WebRequest.DefaultWebProxy = New SiteListDown()
+            Try
+                Assert.Equal({"搜索前请确保可上网 或 设置一个可用代理！搜索引擎连接不上", "共搜索到0条"}, program.Click(program.Control(Of Button)("btnFindproxy")))
+            Finally
+                WebRequest.DefaultWebProxy = systemProxy
+            End Try
         End Using
     End Sub
+
+    ' The web stand-in, but for the proxy list site, which it sends where nothing listens.
+    Private Class SiteListDown
+        Implements IWebProxy
+
+        Public Property Credentials As ICredentials Implements IWebProxy.Credentials
+
+        Public Function GetProxy(ByVal destination As Uri) As Uri Implements IWebProxy.GetProxy
+            Return New Uri(If(destination.Host = "proxylist.example", "http://127.0.0.1:18089", "http://127.0.0.1:18080"))
+        End Function
+
+        Public Function IsBypassed(ByVal host As Uri) As Boolean Implements IWebProxy.IsBypassed
+            Return False
+        End Function
+    End Class
 
     <Fact>
     Public Sub SearchOfATypedSite()
@@ -79,6 +101,22 @@ Public Class WebTests
             Assert.Equal("可用", TestProxies(program))
             program.Run(Sub() program.Control(Of ListBox)("lstproxy").SelectedIndex = 2)
             Assert.Equal("无效代理", TestProxies(program))
+
+            ' 停止测试, then 搜索代理, both clicked while the first proxy is tested: the search runs
+            ' within the test and clears its lists.
+            Dim test As Button = program.Control(Of Button)("btnproxytest")
+            Dim find As Button = program.Control(Of Button)("btnFindproxy")
+            program.Run(Sub()
+                            program.Control(Of CheckBox)("chkSelect").Checked = True
+                            test.PerformClick()
+                            test.BeginInvoke(New MethodInvoker(Sub()
+                                                                  test.PerformClick()
+                                                                  find.PerformClick()
+                                                              End Sub))
+                        End Sub)
+            Assert.Equal("共搜索到7条", program.Answer())
+            Assert.Equal("无可用代理", program.Answer())
+            RunningProgram.WaitFor(Function() program.Run(Function() test.Text = "测试代理"))
         End Using
     End Sub
 

@@ -71,6 +71,10 @@ Public Class WmiTests
             Assert.Equal("取消代理", program.Run(Function() use.Text))
             Assert.Empty(program.Click(use))
             Assert.Equal(0, settings.GetValue("ProxyEnable"))
+
+            settings.DeleteValue("ProxyEnable")
+            program.MouseMove(use)
+            Assert.Equal("使用代理", program.Run(Function() use.Text))
         End Using
     End Sub
 End Class
