@@ -22,27 +22,29 @@ Public Class WebTests
         End Using
     End Sub
 
+    ' Clicks 搜索代理 with the program's requests sent through another proxy, then puts the system
+    ' proxy back.
+    Private Shared Function SearchThrough(ByVal program As RunningProgram, ByVal proxy As IWebProxy) As List(Of String)
+        Dim systemProxy As IWebProxy = WebRequest.DefaultWebProxy
+        WebRequest.DefaultWebProxy = proxy
+        Try
+            Return program.Click(program.Control(Of Button)("btnFindproxy"))
+        Finally
+            WebRequest.DefaultWebProxy = systemProxy
+        End Try
+    End Function
+
     <Fact>
     Public Sub SearchListsTheFirstSiteInTrialMode()
         Using program As New RunningProgram
-            Dim systemProxy As IWebProxy = WebRequest.DefaultWebProxy
-            WebRequest.DefaultWebProxy = New WebProxy("127.0.0.1", 18089) ' nothing listens there
-            Try
-                Assert.Equal({"搜索前请确保可上网 或 设置一个可用代理！"}, program.Click(program.Control(Of Button)("btnFindproxy")))
-            Finally
-                WebRequest.DefaultWebProxy = systemProxy
-            End Try
+            ' Nothing listens on port 18089.
+            Assert.Equal({"搜索前请确保可上网 或 设置一个可用代理！"}, SearchThrough(program, New WebProxy("127.0.0.1", 18089)))
 
             Assert.Equal({"共搜索到7条"}, program.Click(program.Control(Of Button)("btnFindproxy")))
             ' Exact rows: a '9' in the third octet is taken, and no row ends in a NUL.
             Assert.Equal(Rows(FirstSite), Listed(program))
 
-            WebRequest.DefaultWebProxy = New SiteListDown()
-            Try
-                Assert.Equal({"搜索前请确保可上网 或 设置一个可用代理！搜索引擎连接不上", "共搜索到0条"}, program.Click(program.Control(Of Button)("btnFindproxy")))
-            Finally
-                WebRequest.DefaultWebProxy = systemProxy
-            End Try
+            Assert.Equal({"搜索前请确保可上网 或 设置一个可用代理！搜索引擎连接不上", "共搜索到0条"}, SearchThrough(program, New SiteListDown()))
         End Using
     End Sub
 
