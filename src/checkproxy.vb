@@ -6,7 +6,7 @@ Imports System.Net
 Public Class checkproxy
 
     '*******************************
-    Public Shared TBK As Boolean = False
+    Public Shared BypassProxy As Boolean = False
     ''' <summary>
     ''' Returns the elapsed time as "&lt;n&gt;ms", or the literal "超时" on any exception. Callers
     ''' compare results with "超时" and "", so those strings act as status values. The time covers
@@ -49,9 +49,9 @@ Public Class checkproxy
         wbr.Method = "GET" 
 
         wbr.Timeout = RequestTime
-' With TBK set, the request goes direct. Otherwise it keeps the system default proxy and sends the
-' logged-on user's credentials to it.
-if TBK then
+' With BypassProxy set, the request goes direct. Otherwise it keeps the system default proxy and sends
+' the logged-on user's credentials to it.
+if BypassProxy then
 wbr.Proxy =nothing    '清除代理
 else
 
@@ -152,7 +152,7 @@ end if
             httpRequest.Timeout = 8000
 
             '-------------------------------
-            If TBK Then
+            If BypassProxy Then
                 httpRequest.Proxy =nothing 
             End If
             '--------------------------------
@@ -181,7 +181,7 @@ end if
             httpRequest.Method = "GET"
             httpRequest.Timeout = 8000
             '-------------------------------
-            If TBK Then
+            If BypassProxy Then
                 httpRequest.Proxy =  nothing
             End If
             '--------------------------------
@@ -217,7 +217,7 @@ end if
             httpRequest.Method = "GET"
             httpRequest.Timeout = 8000
             '-------------------------------
-            If TBK Then
+            If BypassProxy Then
                 request.Proxy = nothing   
             End If
             '--------------------------------
@@ -408,7 +408,7 @@ Me.visible=true
     ''' <summary>
     ''' Stop flag for buttonTest; reset to False before each run.
     ''' </summary>
-    Public Shared s As Boolean
+    Public Shared StopTesting As Boolean
 
     Private Sub btnFindproxy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFindproxy.Click 'z---click
         Clearlistbox(lstproxy)
@@ -428,16 +428,16 @@ Me.visible=true
             bre = 1
         End Try
         ' First tries the internet through the system proxy settings. If that fails and an
-        ' AutoConfigURL exists, TBK is set so later requests bypass the system proxy. TBK is only
-        ' cleared again when both attempts fail.
+        ' AutoConfigURL exists, BypassProxy is set so later requests bypass the system proxy.
+        ' BypassProxy is only cleared again when both attempts fail.
         Dim h As String = TestWebini("http://www.baidu.com", 3000)
         If h = "超时" And bre = 0 Then
-            TBK = True
+            BypassProxy = True
             h = TestWebini("http://www.baidu.com", 3000)
         End If
         If h = "超时" Then
             MsgBox("搜索前请确保可上网 或 设置一个可用代理！")
-            TBK = False
+            BypassProxy = False
             btnFindproxy.Text = "搜索代理"
             btnFindproxy.Enabled = True
             Me.FindForm.Refresh()
@@ -529,10 +529,10 @@ Me.visible=true
                 End If
 
                 lstproxy.SelectedIndex = j
-                ' s is the stop flag from btnproxytest_Click, checked after each proxy. Rows not
+                ' StopTesting is set by btnproxytest_Click, checked after each proxy. Rows not
                 ' yet tested stay blank and are counted as unavailable below.
                 Application.DoEvents()
-                If s = True Then
+                If StopTesting = True Then
                     Exit For
                 End If
 
@@ -619,14 +619,14 @@ Me.visible=true
         If btnproxytest.Text = "测试代理" Then
 
 
-            s = False
+            StopTesting = False
             Me.BeginInvoke(New MethodInvoker(AddressOf buttonTest))
             btnFindproxy.Enabled = False
             btnUseProxy.Enabled = False
             lstproxy.Enabled = False
             lsttime.Enabled = False
         Else
-            s = True
+            StopTesting = True
             btnFindproxy.Enabled = True
             btnUseProxy.Enabled = True
             lstproxy.Enabled = True
