@@ -104,16 +104,16 @@ end if
 
             ''''''''''''''''''''''''''''''''''''''代理专用设置
 
-            Dim rszidc As RegistryKey
-            Dim vsubreszidc As RegistryKey
+            Dim currentUser As RegistryKey
+            Dim internetSettings As RegistryKey
 
-            rszidc = Registry.CurrentUser
+            currentUser = Registry.CurrentUser
             ' Removes AutoConfigURL so only the manual proxy stays configured. When the value is
             ' absent, ToString throws and the empty Catch ends the method quietly.
-            vsubreszidc = rszidc.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
-            Dim rserr As Object = vsubreszidc.GetValue("AutoConfigURL").ToString
-            If rserr IsNot Nothing Then
-                vsubreszidc.DeleteValue("AutoConfigURL")
+            internetSettings = currentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
+            Dim autoConfigUrl As Object = internetSettings.GetValue("AutoConfigURL").ToString
+            If autoConfigUrl IsNot Nothing Then
+                internetSettings.DeleteValue("AutoConfigURL")
             End If
 
         Catch ex As Exception
@@ -126,17 +126,17 @@ end if
     ''' </summary>
     Sub CancelProxy() '取消代理'
         Try
-            Dim rszidc As RegistryKey
-            Dim vsubreszidc As RegistryKey
+            Dim currentUser As RegistryKey
+            Dim internetSettings As RegistryKey
 
-            rszidc = Registry.CurrentUser
-            vsubreszidc = rszidc.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
+            currentUser = Registry.CurrentUser
+            internetSettings = currentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
 
-            vsubreszidc.SetValue("ProxyEnable", 0, RegistryValueKind.DWord)
+            internetSettings.SetValue("ProxyEnable", 0, RegistryValueKind.DWord)
 
-            Dim rserr As Object = vsubreszidc.GetValue("AutoConfigURL").ToString
-            If rserr IsNot Nothing Then
-                vsubreszidc.DeleteValue("AutoConfigURL")
+            Dim autoConfigUrl As Object = internetSettings.GetValue("AutoConfigURL").ToString
+            If autoConfigUrl IsNot Nothing Then
+                internetSettings.DeleteValue("AutoConfigURL")
             End If
 
         Catch ex As Exception
@@ -418,20 +418,20 @@ Me.visible=true
         btnFindproxy.Enabled = False
         Me.FindForm.Refresh()
 
-        Dim rsz As RegistryKey = Registry.CurrentUser
-        Dim vsubresz As RegistryKey = rsz.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
-        Dim rserr
-        Dim bre As Integer = 0
+        Dim currentUser As RegistryKey = Registry.CurrentUser
+        Dim internetSettings As RegistryKey = currentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
+        Dim autoConfigUrl
+        Dim noAutoConfigUrl As Integer = 0
         Try
-            rserr = vsubresz.GetValue("AutoConfigURL").ToString
+            autoConfigUrl = internetSettings.GetValue("AutoConfigURL").ToString
         Catch ex As Exception
-            bre = 1
+            noAutoConfigUrl = 1
         End Try
         ' First tries the internet through the system proxy settings. If that fails and an
         ' AutoConfigURL exists, BypassProxy is set so later requests bypass the system proxy.
         ' BypassProxy is only cleared again when both attempts fail.
         Dim h As String = TestWebini("http://www.baidu.com", 3000)
-        If h = "超时" And bre = 0 Then
+        If h = "超时" And noAutoConfigUrl = 0 Then
             BypassProxy = True
             h = TestWebini("http://www.baidu.com", 3000)
         End If
@@ -716,19 +716,19 @@ Me.visible=true
     End Sub
 
     Private Sub btnUseProxy_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnUseProxy.MouseMove
-        Dim rsz As RegistryKey = Registry.CurrentUser
-        Dim vsubresz As RegistryKey = rsz.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
-        Dim bre As Integer = 0
+        Dim currentUser As RegistryKey = Registry.CurrentUser
+        Dim internetSettings As RegistryKey = currentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
+        Dim noAutoConfigUrl As Integer = 0
 
-        Dim prs As Object = vsubresz.GetValue("ProxyEnable", 0).ToString
+        Dim proxyEnable As Object = internetSettings.GetValue("ProxyEnable", 0).ToString
         Try
-            Dim rserr = vsubresz.GetValue("AutoConfigURL").ToString
+            Dim autoConfigUrl = internetSettings.GetValue("AutoConfigURL").ToString
         Catch ex As Exception
-            bre = 1
+            noAutoConfigUrl = 1
         End Try
         ' Offers "取消代理" only when nothing is selected and a proxy or auto-config URL is active. A
         ' click then runs CancelProxy instead of applying a proxy.
-        If lstproxy.SelectedIndex < 0 And lsttime.SelectedIndex < 0 And (bre = 0 Or prs = 1) Then
+        If lstproxy.SelectedIndex < 0 And lsttime.SelectedIndex < 0 And (noAutoConfigUrl = 0 Or proxyEnable = 1) Then
             btnUseProxy.Text = "取消代理"
         Else
             btnUseProxy.Text = "使用代理"
@@ -821,39 +821,39 @@ Me.visible=true
     ''' </summary>
     Private Sub btnsave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnsave.Click '保存原来ie代理设置
 
-        Dim rsz As RegistryKey = Registry.CurrentUser
-        Dim Frsz As RegistryKey = rsz.OpenSubKey("Software\", True)
-        Dim vsubresz As RegistryKey = rsz.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
-        Dim Frszname
-        Frszname = Frsz.CreateSubKey("Findproxy")
+        Dim currentUser As RegistryKey = Registry.CurrentUser
+        Dim software As RegistryKey = currentUser.OpenSubKey("Software\", True)
+        Dim internetSettings As RegistryKey = currentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
+        Dim findproxyKey
+        findproxyKey = software.CreateSubKey("Findproxy")
         Try
-            Dim Pren = vsubresz.GetValue("ProxyEnable")
-            If Pren = 0 Then
-                Frszname.SetValue("ProxyServerValue", "", RegistryValueKind.String)
+            Dim proxyEnable = internetSettings.GetValue("ProxyEnable")
+            If proxyEnable = 0 Then
+                findproxyKey.SetValue("ProxyServerValue", "", RegistryValueKind.String)
                 Try
-                    Dim Prav = vsubresz.GetValue("AutoConfigURL").ToString
-                    Frszname.SetValue("ProxyPacValue", Prav, RegistryValueKind.String)
+                    Dim autoConfigUrl = internetSettings.GetValue("AutoConfigURL").ToString
+                    findproxyKey.SetValue("ProxyPacValue", autoConfigUrl, RegistryValueKind.String)
                 Catch ex As Exception
 
-                    Frszname.SetValue("ProxyPacValue", "", RegistryValueKind.String)
+                    findproxyKey.SetValue("ProxyPacValue", "", RegistryValueKind.String)
                 End Try
 
 
             Else
                 Try
-                    Dim psv = vsubresz.GetValue("ProxyServer").ToString()
-                    Frszname.SetValue("ProxyServerValue", psv, RegistryValueKind.String)
+                    Dim proxyServer = internetSettings.GetValue("ProxyServer").ToString()
+                    findproxyKey.SetValue("ProxyServerValue", proxyServer, RegistryValueKind.String)
 
                 Catch ex As Exception
-                    Frszname.SetValue("ProxyServerValue", "ProxyServerValueStrange", RegistryValueKind.String)
+                    findproxyKey.SetValue("ProxyServerValue", "ProxyServerValueStrange", RegistryValueKind.String)
                 End Try
 
                 Try
-                    Dim pav = vsubresz.GetValue("AutoConfigURL").ToString
-                    Frszname.SetValue("ProxyPacValue", pav, RegistryValueKind.String)
+                    Dim autoConfigUrl = internetSettings.GetValue("AutoConfigURL").ToString
+                    findproxyKey.SetValue("ProxyPacValue", autoConfigUrl, RegistryValueKind.String)
                 Catch ex As Exception
 
-                    Frszname.SetValue("ProxyPacValue", "", RegistryValueKind.String)
+                    findproxyKey.SetValue("ProxyPacValue", "", RegistryValueKind.String)
                 End Try
 
 
@@ -877,23 +877,23 @@ Me.visible=true
     Private Sub btnrestore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnrestore.Click
 
 
-        Dim rsz As RegistryKey = Registry.CurrentUser
-        Dim Frsz As RegistryKey = rsz.OpenSubKey("Software\", True)
-        Dim vsubresz As RegistryKey = rsz.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
-        Dim Frszname
-        Frszname = Frsz.CreateSubKey("Findproxy")
-        Frszname = Frsz.OpenSubKey("Findproxy", True)
+        Dim currentUser As RegistryKey = Registry.CurrentUser
+        Dim software As RegistryKey = currentUser.OpenSubKey("Software\", True)
+        Dim internetSettings As RegistryKey = currentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
+        Dim findproxyKey
+        findproxyKey = software.CreateSubKey("Findproxy")
+        findproxyKey = software.OpenSubKey("Findproxy", True)
 
         ' Each saved value is deleted once applied. A second restore finds nothing, and ToString
         ' on the missing value throws into the empty Catch, so the settings are left unchanged.
         Try
-            Dim prav = Frszname.GetValue("ProxyPacValue").ToString
-            If prav = "" Then
-                Frszname.DeleteValue("ProxyPacValue")
-                vsubresz.DeleteValue("AutoConfigURL")
+            Dim proxyPacValue = findproxyKey.GetValue("ProxyPacValue").ToString
+            If proxyPacValue = "" Then
+                findproxyKey.DeleteValue("ProxyPacValue")
+                internetSettings.DeleteValue("AutoConfigURL")
             Else
-                vsubresz.SetValue("AutoConfigURL", prav, RegistryValueKind.String)
-                Frszname.DeleteValue("ProxyPacValue")
+                internetSettings.SetValue("AutoConfigURL", proxyPacValue, RegistryValueKind.String)
+                findproxyKey.DeleteValue("ProxyPacValue")
 
             End If
 
@@ -902,26 +902,26 @@ Me.visible=true
         End Try
 
         Try
-            Dim psv = Frszname.GetValue("ProxyServerValue").ToString
+            Dim proxyServerValue = findproxyKey.GetValue("ProxyServerValue").ToString
 
-            If psv = "" Then
-                vsubresz.SetValue("ProxyEnable", 0)
-                Frszname.DeleteValue("ProxyServerValue")
-            ElseIf psv = "ProxyServerValueStrange" Then
+            If proxyServerValue = "" Then
+                internetSettings.SetValue("ProxyEnable", 0)
+                findproxyKey.DeleteValue("ProxyServerValue")
+            ElseIf proxyServerValue = "ProxyServerValueStrange" Then
                 ' The "Strange" marker turns the proxy on but deletes ProxyServer, because the
                 ' saved server value is unknown.
-                vsubresz.SetValue("ProxyEnable", 1)
+                internetSettings.SetValue("ProxyEnable", 1)
                 Try
 
-                    vsubresz.DeleteValue("ProxyServer")
-                    Frszname.DeleteValue("ProxyServerValue")
+                    internetSettings.DeleteValue("ProxyServer")
+                    findproxyKey.DeleteValue("ProxyServerValue")
                 Catch ex As Exception
-                    Frszname.DeleteValue("ProxyServerValue")
+                    findproxyKey.DeleteValue("ProxyServerValue")
                 End Try
             Else
-                vsubresz.SetValue("ProxyEnable", 1)
-                vsubresz.SetValue("ProxyServer", psv, RegistryValueKind.String)
-                Frszname.DeleteValue("ProxyServerValue")
+                internetSettings.SetValue("ProxyEnable", 1)
+                internetSettings.SetValue("ProxyServer", proxyServerValue, RegistryValueKind.String)
+                findproxyKey.DeleteValue("ProxyServerValue")
             End If
 
         Catch ex As Exception
