@@ -164,11 +164,11 @@ end if
 
             Dim st As String = MyStreamReader.ReadToEnd
             response.Close()
-            Dim num As Integer = st.IndexOf("hyadv<a href=")
+            Dim advIndex As Integer = st.IndexOf("hyadv<a href=")
             ' "hyadv<a href=" is 13 characters plus the opening quote, hence 14. The extra 1 in
             ' the length drops the closing quote before the space.
-            Dim num2 = st.IndexOf(" ", num + 14)
-            Dim adv = st.Substring(num + 14, num2 - num - 15)
+            Dim spaceIndex = st.IndexOf(" ", advIndex + 14)
+            Dim adv = st.Substring(advIndex + 14, spaceIndex - advIndex - 15)
             searchAdvSite = adv
         Catch ex As Exception
             searchAdvSite = Nothing
@@ -192,18 +192,18 @@ end if
             response.Close()
             Dim siteIndex = st.IndexOf("hysite")
             ' The count is the single character after "hysite", so at most 9 sites can be listed.
-            Dim num1 As Integer = st.Substring(siteIndex + 6, 1)
-            Dim sa(num1 - 1) As String
-            For i As Integer = 0 To num1 - 1
+            Dim siteCount As Integer = st.Substring(siteIndex + 6, 1)
+            Dim sites(siteCount - 1) As String
+            For i As Integer = 0 To siteCount - 1
                 ' A marker like "hysite2-1<a href=" is 17 characters and the opening quote makes
                 ' 18. The length subtracts one more to drop the closing quote. Example: marker at
                 ' 0, a 10-character URL from 18 to 27, quote at 28, space at 29: 29 - 0 - 19 = 10.
-                Dim num2 As Integer = st.IndexOf("hysite" & num1 & "-" & i + 1 & "<a href=")
-                Dim num3 As Integer = st.IndexOf(" ", num2 + 18)
-                Dim site As String = st.Substring(num2 + 18, num3 - num2 - 19)
-                sa(i) = site
+                Dim linkIndex As Integer = st.IndexOf("hysite" & siteCount & "-" & i + 1 & "<a href=")
+                Dim spaceIndex As Integer = st.IndexOf(" ", linkIndex + 18)
+                Dim site As String = st.Substring(linkIndex + 18, spaceIndex - linkIndex - 19)
+                sites(i) = site
             Next
-            SearchSiteaddresslist = sa
+            SearchSiteaddresslist = sites
         Catch ex As Exception
             SearchSiteaddresslist = Nothing
         End Try
@@ -227,20 +227,20 @@ end if
             Dim st As String = MyStreamReader.ReadToEnd
             response.Close()
             Dim bytes As Byte() = System.Text.Encoding.ASCII.GetBytes(st)
-            Dim Len = bytes.Length
+            Dim byteCount = bytes.Length
             If bytes(0) <> 46 Then
             End If
             ' Scans the page one ASCII byte at a time for text shaped like "a.b.c.d:port".
             ' Non-ASCII characters become '?' in the byte array, one byte per character, so byte
             ' offsets still match positions in st. A candidate must start with a digit 1-9, and
             ' the inner loop looks at most 19 bytes past it, and not past the page's end.
-            For index As Integer = 0 To Len - 10
+            For index As Integer = 0 To byteCount - 10
                 If bytes(index) <= 57 And bytes(index) > 48 Then
                     Dim IPCount As Integer = 0
                     Dim Count As Integer = 0
                     Dim seckey As Integer = 0
                     Dim portkey As Integer = 0
-                    For i As Integer = 1 To Math.Min(19, Len - 1 - index)
+                    For i As Integer = 1 To Math.Min(19, byteCount - 1 - index)
                         If i <= 7 Then
                             If bytes(index + i) <= 57 And bytes(index + i) >= 48 Then
                             ElseIf bytes(index + i) = 46 Then
@@ -292,20 +292,20 @@ end if
                                 Else
                                     If portkey = 1 Then
 
-                                        Dim proxypost As String = ""
+                                        Dim proxyAddress As String = ""
                                         ' Copies the bytes index..index+i-1, that is "ip:port",
                                         ' from the start digit up to the byte that ended the port.
-                                        Dim text1(i - 1) As Byte
+                                        Dim addressBytes(i - 1) As Byte
                                         For b As Integer = 0 To (i - 1)
-                                            text1(b) = bytes(index + b)
+                                            addressBytes(b) = bytes(index + b)
                                         Next
-                                        proxypost = System.Text.Encoding.Default.GetString(text1)
+                                        proxyAddress = System.Text.Encoding.Default.GetString(addressBytes)
                                         ' The row text must keep exactly one ':' before the ip and
                                         ' one between ip and port. buttonTest and
                                         ' btnUseProxy_Click split on ':' and read parts 1 and 2.
                                         ' The running number comes from lstproxy's count, whatever
                                         ' lstbox is.
-                                        lstbox.Items.Add("......在线代理地址" & lstproxy.Items.Count + 1 & ".....................................:" & proxypost)
+                                        lstbox.Items.Add("......在线代理地址" & lstproxy.Items.Count + 1 & ".....................................:" & proxyAddress)
                                     End If
 
                                     index = index + i + 1
