@@ -32,7 +32,6 @@ Public Class checkproxy
             ' TotalMilliseconds is a Double; assigning it to Integer rounds to the nearest whole
             ' number.
             Dim ms As Integer = (timeend - timestart).TotalMilliseconds
-            Dim dataStream As System.IO.Stream = wrp.GetResponseStream()
             wrp.Close()
             Return ms & "ms"
         Catch ex As Exception
@@ -63,7 +62,6 @@ end if
             Dim wrp As System.Net.WebResponse = wbr.GetResponse
             Dim timeend As DateTime = DateTime.Now
             Dim ms As Integer = (timeend - timestart).TotalMilliseconds
-            Dim dataStream As System.IO.Stream = wrp.GetResponseStream()
             wrp.Close()
             Return ms & "ms"
         Catch ex As Exception
@@ -72,8 +70,8 @@ end if
     End Function
 
 
-    Sub Clearlistbox(ByVal listboxName) '清空listbox
-        listboxName.items.clear()
+    Sub Clearlistbox(ByVal box) '清空listbox
+        box.items.clear()
     End Sub
 
     Sub Inilistbox(ByVal box) '初始化listbox
@@ -410,7 +408,7 @@ Me.visible=true
     ''' </summary>
     Public Shared StopTesting As Boolean
 
-    Private Sub btnFindproxy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFindproxy.Click 'z---click
+    Private Sub btnFindproxy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFindproxy.Click
         Clearlistbox(lstproxy)
         Clearlistbox(lsttime)
 
@@ -430,12 +428,12 @@ Me.visible=true
         ' First tries the internet through the system proxy settings. If that fails and an
         ' AutoConfigURL exists, BypassProxy is set so later requests bypass the system proxy.
         ' BypassProxy is only cleared again when both attempts fail.
-        Dim h As String = TestWebini("http://www.baidu.com", 3000)
-        If h = "超时" And noAutoConfigUrl = 0 Then
+        Dim elapsed As String = TestWebini("http://www.baidu.com", 3000)
+        If elapsed = "超时" And noAutoConfigUrl = 0 Then
             BypassProxy = True
-            h = TestWebini("http://www.baidu.com", 3000)
+            elapsed = TestWebini("http://www.baidu.com", 3000)
         End If
-        If h = "超时" Then
+        If elapsed = "超时" Then
             MsgBox("搜索前请确保可上网 或 设置一个可用代理！")
             BypassProxy = False
             btnFindproxy.Text = "搜索代理"
@@ -485,12 +483,12 @@ Me.visible=true
         ' another thread. DoEvents after each proxy lets the 停止测试 click through.
         CheckForIllegalCrossThreadCalls = False '忽略跨线程调用操作UI的异常
 
-        Dim i As Object = lstproxy.Items.Count
-        Dim b As Integer = 0
+        Dim proxyCount As Integer = lstproxy.Items.Count
+        Dim unavailableCount As Integer = 0
         btnproxytest.Text = "停止测试"
         Me.FindForm.Refresh()
         If chkSelect.CheckState = CheckState.Checked Then
-            If i = 0 Then
+            If proxyCount = 0 Then
                 MsgBox("没有可测试的代理")
             End If
 
@@ -500,7 +498,7 @@ Me.visible=true
             Inilistbox(lsttime)
 
 
-            For j As Integer = 0 To (i - 1)
+            For j As Integer = 0 To (proxyCount - 1)
                 If j > 0 Then
                     ' Changing the selection raises lstproxy_SelectedIndexChanged, which unchecks
                     ' chkSelect. The loop has already read CheckState, so it keeps testing all
@@ -509,10 +507,9 @@ Me.visible=true
                 End If
                 Dim str As String
                 str = lstproxy.Items(j)
-                Dim PRX = (Split(Str, ":"))
+                Dim PRX = Split(str, ":")
 
-                Dim Prxlg = PRX.length
-                If Prxlg < 3 Then
+                If PRX.Length < 3 Then
                     lsttime.Items.RemoveAt(j)
                     lsttime.Items.Insert(j, "超时")
 
@@ -541,16 +538,16 @@ Me.visible=true
             ' clears both lists.
             For j As Integer = 0 To (lsttime.Items.Count - 1)
                 If lsttime.Items.Item(j) = "超时" Or lsttime.Items.Item(j) = "" Then
-                    b = b + 1
+                    unavailableCount = unavailableCount + 1
                 End If
             Next
-            If (lsttime.Items.Count - b) = 0 Then
+            If (lsttime.Items.Count - unavailableCount) = 0 Then
                 MsgBox("无可用代理")
             Else
-                MsgBox("可用代理" & (lsttime.Items.Count - b) & "个")
+                MsgBox("可用代理" & (lsttime.Items.Count - unavailableCount) & "个")
             End If
         Else
-            If i = 0 Then
+            If proxyCount = 0 Then
                 MsgBox("没有可测试的代理")
 
 
@@ -559,17 +556,16 @@ Me.visible=true
             Else
 
 
-                Dim n As Object
+                Dim n As Integer
                 n = lstproxy.SelectedIndex
                 Dim str As String
                 str = lstproxy.Items(n)
-                Dim PRX = (Split(Str, ":"))
+                Dim PRX = Split(str, ":")
 
-                Dim Prxlg = PRX.Length
 
                 Dim ip As String
                 Dim port As String
-                If Prxlg < 3 Then
+                If PRX.Length < 3 Then
                     ' Inilistbox appends a blank for every lstproxy item without clearing. After
                     ' this, lsttime has at least as many rows as lstproxy, so index n exists.
                     If lsttime.Items.Count < lstproxy.Items.Count Then
@@ -647,10 +643,10 @@ Me.visible=true
                 If Me.Text = "hy试用版-搜索结果很少,只能使用前6个代理" Then
                     ' Trial mode only allows the first six rows, indexes 0 to 5.
                     If lstproxy.SelectedIndex <= 5 Then
-                        Dim str As Object
+                        Dim str As String
                         str = lstproxy.Items(lstproxy.SelectedIndex)
-                        Dim PRX = (Split(str, ":"))
-                        Dim PRXL As Object
+                        Dim PRX = Split(str, ":")
+                        Dim PRXL As String
                         Try
                             ' Rows without two ':' parts throw here and are reported as invalid;
                             ' the settings are not changed.
@@ -664,10 +660,10 @@ Me.visible=true
                         MsgBox("试用版!、只能使用第6个以内的代理")
                     End If
                 Else
-                    Dim str As Object
+                    Dim str As String
                     str = lstproxy.Items(lstproxy.SelectedIndex)
-                    Dim PRX = (Split(str, ":"))
-                    Dim PRXL As Object
+                    Dim PRX = Split(str, ":")
+                    Dim PRXL As String
                     Try
                         PRXL = PRX(1) + ":" + PRX(2)
                         MsgBox("已使用代理" + PRX(0))
