@@ -447,24 +447,20 @@ Me.visible=true
             ' Trial mode is detected by comparing the window caption with the exact text set in
             ' checkproxy_Load. The caption strings there, here and in btnUseProxy_Click must stay
             ' identical.
-            If Me.Text = "hy试用版-搜索结果很少,只能使用前6个代理" Then
-                Try
+            Try
+                If Me.Text = "hy试用版-搜索结果很少,只能使用前6个代理" Then
                     SearchProxy(SearchSiteaddresslist.GetValue(0), lstproxy)
-                Catch ex As Exception
-                    MsgBox("搜索前请确保可上网 或 设置一个可用代理！搜索引擎连接不上")
-                End Try
-            Else
-                Try
+                Else
                     ' Every reference to SearchSiteaddresslist downloads and parses the list page
                     ' again, including the Length check. A Nothing result throws here and reaches
                     ' the Catch below.
                     For j As Integer = 0 To SearchSiteaddresslist.Length - 1
                         SearchProxy(SearchSiteaddresslist.GetValue(j), lstproxy)
                     Next
-                Catch ex As Exception
-                    MsgBox("搜索前请确保可上网 或 设置一个可用代理！搜索引擎连接不上")
-                End Try
-            End If
+                End If
+            Catch ex As Exception
+                MsgBox("搜索前请确保可上网 或 设置一个可用代理！搜索引擎连接不上")
+            End Try
             btnFindproxy.Text = "搜索代理"
             btnFindproxy.Enabled = True
             Me.FindForm.Refresh()
